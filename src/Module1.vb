@@ -42,46 +42,46 @@ Module Module1
         ' Begin is swallowed without action and never reaches the original procedure.
         If Msg = WM_CLN_DOWN_FILE_BEGIN Then
         ElseIf Msg = WM_CLN_DOWN_FILE_PERCENT Then
-            BRATETO_MainForm.m_ctrlProgressDown.Value = CType(wParam, Integer)
-            BRATETO_MainForm.m_strDownloadPercent.Text = "Percent:" & CStr(wParam) & "%"
+            CFX_MainForm.m_ctrlProgressDown.Value = CType(wParam, Integer)
+            CFX_MainForm.m_strDownloadPercent.Text = "Percent:" & CStr(wParam) & "%"
 
         ElseIf Msg = WM_CLN_DOWN_FILE_END Then
-            BRATETO_MainForm.m_ctrlProgressDown.Value = 100
+            CFX_MainForm.m_ctrlProgressDown.Value = 100
             If MsgBox("Download Finished.Do you want to view the file?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 ' The image path is the SDK path, then the fax ID, then ".tif".
-                Shell("explorer " & BRATETO_MainForm.m_Connection.GetSDKPath() & BRATETO_MainForm.m_strFaxFileID.Text & ".tif", AppWinStyle.NormalFocus)
+                Shell("explorer " & CFX_MainForm.m_Connection.GetSDKPath() & CFX_MainForm.m_strFaxFileID.Text & ".tif", AppWinStyle.NormalFocus)
             End If
 
         ElseIf Msg = WM_CLN_NOTIFY_SEND_FAX Then
             strInfo = "Send Fax ID:" & wParam.ToString() & " SVR:" & DEC_to_HEX(CType(lParam, Long))
-            BRATETO_MainForm.m_lbMessage.Items.Add(strInfo)
+            CFX_MainForm.m_lbMessage.Items.Add(strInfo)
             ' Selecting the last item keeps the newest notice in view.
-            BRATETO_MainForm.m_lbMessage.SelectedItem = BRATETO_MainForm.m_lbMessage.Items(BRATETO_MainForm.m_lbMessage.Items.Count - 1)
-            BRATETO_MainForm.m_nSendTaskID.Text = CStr(wParam)
+            CFX_MainForm.m_lbMessage.SelectedItem = CFX_MainForm.m_lbMessage.Items(CFX_MainForm.m_lbMessage.Items.Count - 1)
+            CFX_MainForm.m_nSendTaskID.Text = CStr(wParam)
 
 
             Dim CorpName As String
             Dim nPercent As Integer
-            CorpName = BRATETO_MainForm.m_Connection.GetSendFaxStatus(CLng(BRATETO_MainForm.m_nSendTaskID.Text))
+            CorpName = CFX_MainForm.m_Connection.GetSendFaxStatus(CLng(CFX_MainForm.m_nSendTaskID.Text))
             ' If reading the status fails, the remaining status, page and progress updates are
             ' skipped.
             On Error GoTo MsgError
-            BRATETO_MainForm.m_strSendStatus.Text = BRATETO_MainForm.m_Connection.GetValue(CorpName, "STATUS")
-            BRATETO_MainForm.m_strSendPage.Text = BRATETO_MainForm.m_Connection.GetValue(CorpName, "PAGE")
+            CFX_MainForm.m_strSendStatus.Text = CFX_MainForm.m_Connection.GetValue(CorpName, "STATUS")
+            CFX_MainForm.m_strSendPage.Text = CFX_MainForm.m_Connection.GetValue(CorpName, "PAGE")
 
-            nPercent = BRATETO_MainForm.m_Connection.GetValue(CorpName, "PERCENT")
-            BRATETO_MainForm.m_ctrlProgressSend.Value = nPercent
+            nPercent = CFX_MainForm.m_Connection.GetValue(CorpName, "PERCENT")
+            CFX_MainForm.m_ctrlProgressSend.Value = nPercent
 MsgError:
 
         ElseIf Msg = WM_CLN_NOTIFY_RECV_FAX Then
             strInfo = "New Fax ID:" & wParam.ToString() & " SVR:" & DEC_to_HEX(CType(lParam, Long))
-            BRATETO_MainForm.m_lbMessage.Items.Add(strInfo)
-            BRATETO_MainForm.m_lbMessage.SelectedItem = BRATETO_MainForm.m_lbMessage.Items(BRATETO_MainForm.m_lbMessage.Items.Count - 1)
+            CFX_MainForm.m_lbMessage.Items.Add(strInfo)
+            CFX_MainForm.m_lbMessage.SelectedItem = CFX_MainForm.m_lbMessage.Items(CFX_MainForm.m_lbMessage.Items.Count - 1)
 
             ' Stores the fax ID minus one, so wParam 12 gives 11, before triggering the fetch.
-            BRATETO_MainForm.m_nFaxTaskID.Text = CType(wParam - 1, String)
+            CFX_MainForm.m_nFaxTaskID.Text = CType(wParam - 1, String)
 
-            BRATETO_MainForm.ButtonGetFax.PerformClick()
+            CFX_MainForm.ButtonGetFax.PerformClick()
 
         Else
             ' Only messages not handled above reach the original procedure; handled ones return

@@ -134,10 +134,13 @@ Friend Module Window
         Run(Sub() If Form.ButtonLogout.Enabled Then Form.ButtonLogout.PerformClick())
     End Sub
 
-    ''' <summary>A fax arriving at the server: a TIFF copied into inbox/, written at the given time.</summary>
+    ''' <summary>A fax arriving at the server: a TIFF moved into inbox/, written now or at the given time.</summary>
     Public Sub Deliver(ByVal fileId As String, Optional ByVal written As DateTime? = Nothing)
+        Dim arriving = Path.Combine(SDKPath, fileId & ".arriving")
+        File.Copy(Path.Combine(SDKPath, "mp.tif"), arriving, True)
+        File.SetLastWriteTime(arriving, If(written, DateTime.Now))
         Dim fax = Path.Combine(SDKPath, "inbox", fileId & ".tif")
-        File.Copy(Path.Combine(SDKPath, "mp.tif"), fax, True)
-        If written.HasValue Then File.SetLastWriteTime(fax, written.Value)
+        File.Delete(fax)
+        File.Move(arriving, fax)
     End Sub
 End Module

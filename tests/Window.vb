@@ -20,6 +20,7 @@ Friend Module Window
     Public OpenedWith As String()
     Public BoxesAtOpen As String()
     Public FileToChoose As String
+    Private DialogOpened As DateTime?
 
     Public ReadOnly Property Form As CFX_MainForm
         Get
@@ -74,7 +75,12 @@ Friend Module Window
                 CType(Field(box.GetType(), box, "buttons"), Button())(0).PerformClick()
             End If
         Next
-        If m_Form IsNot Nothing AndAlso FileToChoose IsNot Nothing AndAlso CType(Field(GetType(FileDialog), m_Form.SendFD, "form"), Form).Visible Then
+        If m_Form Is Nothing OrElse Not CType(Field(GetType(FileDialog), m_Form.SendFD, "form"), Form).Visible Then
+            DialogOpened = Nothing
+        ElseIf DialogOpened Is Nothing Then
+            DialogOpened = DateTime.Now
+        ElseIf FileToChoose IsNot Nothing AndAlso DateTime.Now > DialogOpened.Value.AddSeconds(1) Then
+            ' The dialog has listed its folder by now, as a person would see it before typing.
             CType(Field(GetType(FileDialog), m_Form.SendFD, "fileNameComboBox"), ComboBox).Text = FileToChoose
             FileToChoose = Nothing
             CType(Field(GetType(FileDialog), m_Form.SendFD, "openSaveButton"), Button).PerformClick()

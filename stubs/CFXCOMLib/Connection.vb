@@ -169,8 +169,9 @@ Public Class Connection
 
     Public Function ConvertToTiff(ByVal source As String, ByVal target As String) As String
         Try
-            Using picture = Image.FromFile(source)
-                picture.Save(target, ImageFormat.Tiff)
+            ' Redrawn in full colour first: libgdiplus saves no TIFF from 1-bit or grey images.
+            Using picture = Image.FromFile(source), page As New Bitmap(picture)
+                page.Save(target, ImageFormat.Tiff)
             End Using
         Catch ex As Exception
             Return Fail("Cannot convert " & source & " to TIFF: " & ex.Message)

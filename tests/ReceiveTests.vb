@@ -7,6 +7,14 @@ Public Class ReceiveTests
             End Sub)
     End Sub
 
+    ''' <summary>A fax received under that file ID, not yet downloaded, in Fax File.</summary>
+    Private Shared Sub ReceiveToDownload(ByVal fileId As String)
+        LogIn()
+        Deliver(fileId)
+        File.Delete(SDKPath & fileId & ".tif")
+        Run(Sub() Form.m_strFaxFileID.Text = fileId)
+    End Sub
+
     <Fact>
     Public Sub GetFaxShowsEachNewFaxInTurnThenNoNewFax()
         LogIn()
@@ -33,10 +41,7 @@ Public Class ReceiveTests
 
     <Fact>
     Public Sub DownloadFaxCopiesTheFaxAndOffersToViewIt()
-        LogIn()
-        Deliver("copied")
-        File.Delete(SDKPath & "copied.tif")
-        Run(Sub() Form.m_strFaxFileID.Text = "copied")
+        ReceiveToDownload("copied")
         Assert.Equal({"Download Finished.Do you want to view the file?"}, Press(Form.ButtonDownFile2))
         Assert.Equal(File.ReadAllBytes(SDKPath & "mp.tif"), File.ReadAllBytes(SDKPath & "copied.tif"))
 
@@ -51,10 +56,7 @@ Public Class ReceiveTests
 
     <Fact>
     Public Sub StartDownloadReportsItsProgressThroughTheWindowProcedure()
-        LogIn()
-        Deliver("streamed")
-        File.Delete(SDKPath & "streamed.tif")
-        Run(Sub() Form.m_strFaxFileID.Text = "streamed")
+        ReceiveToDownload("streamed")
         Assert.Empty(Press(Form.ButtonDownFile))
         WaitFor(Function() Form.m_strDownloadPercent.Text = "Percent:50%")
         WaitFor(Function() BoxesSince().Length > 0)

@@ -8,7 +8,7 @@ Public Class CFX_MainForm
 
     Private Sub ButtonLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogin.Click
         Dim session As String
-        session = m_Connection.Login(m_strAddress.Text, m_strUserName.Text, m_strPassword.Text)
+        session = m_Connection?.Login(m_strAddress.Text, m_strUserName.Text, m_strPassword.Text)
         If session = "SUCCESS" Then
             m_strLoginState.Text = "Login success!"
             ButtonLogout.Enabled = True
@@ -30,14 +30,12 @@ Public Class CFX_MainForm
         If session = "SUCCESS" Then
             ButtonLogout.Enabled = False
             ButtonLogin.Enabled = True
-
+            m_strLoginState.Text = "Logout done!"
         Else
-            ' On failure Logout stays enabled and Login is not touched. The state label below is
-            ' set either way.
+            ' On failure Logout stays enabled and Login is not touched.
             ButtonLogout.Enabled = True
 
         End If
-        m_strLoginState.Text = "Logout done!"
     End Sub
 
     Private Sub CFX_SDK_VB6_SAMPLE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -82,7 +80,7 @@ Errline:
         Dim taskInfo, strError As String
         Dim num As Integer
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -126,7 +124,7 @@ Errline:
     Private Sub ButtonGetSvrInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonGetSvrInfo.Click
         Dim info As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -140,7 +138,7 @@ Errline:
 
     Private Sub ButtonGetServerBusy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonGetServerBusy.Click
         Dim nValue As Long
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -159,7 +157,7 @@ Errline:
     Private Sub ButtonDownFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDownFile.Click
         Dim DownRes As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -182,7 +180,7 @@ Errline:
     Private Sub ButtonDownFile2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDownFile2.Click
         Dim DownRes As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -208,7 +206,7 @@ Errline:
     Private Sub ButtonSendFax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSendFax.Click
         Dim strTypeName As String
         Dim nTaskID As Integer
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -265,7 +263,7 @@ Errline:
     Private Sub ButtonBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBrowse.Click
         With SendFD
             .Filter = "All supported files|*.tif;*.tiff;*.jpg;*.jpeg;*.gif;*.tga;*.png;*.pcx;*.bmp;*.pdf;*.txt;*.rtf;*.htm;*.html;*.doc;*.docx;*.xls;*.xlsx;*.ppt;*.pptx;*.pps"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         Dim strFilePath As String
@@ -276,7 +274,7 @@ Errline:
 
     Private Sub ButtonGroupFax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonGroupFax.Click
         Dim nTaskID As Long
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -309,7 +307,7 @@ Errline:
     Private Sub ButtonGetStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonGetStatus.Click
         Dim info, strError As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -336,7 +334,7 @@ Errline:
     Private Sub ButtonStopSendFax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStopSendFax.Click
         Dim info, strError As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -362,7 +360,7 @@ Errline:
     Private Sub ButtonRetrySendFax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRetrySendFax.Click
         Dim info, strError As String
 
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             MsgBox("WARNNING: Please login first.")
             Exit Sub
         End If
@@ -385,7 +383,7 @@ Errline:
 
     Private Sub m_bMessage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_bMessage.CheckedChanged
         Dim info As String
-        If m_Connection.GetLoginInfo("STATUS") <> "CONNECTED" Then
+        If m_Connection?.GetLoginInfo("STATUS") <> "CONNECTED" Then
             If m_bMessage.Checked Then
                 MsgBox("WARNNING: Please login first.")
                 ' Resetting Checked raises this handler again. Still not connected and now
@@ -400,8 +398,10 @@ Errline:
             ' Event names are joined with "|".
             info = m_Connection.RegMessage("RECV_FAX|SEND_FAX", Me.Handle, 0, 0)
             If info <> "SUCCESS" Then
-                ' Resetting Checked raises this handler again, which takes the unchecked branch.
+                ' Checked is reset without raising this handler again.
+                RemoveHandler m_bMessage.CheckedChanged, AddressOf m_bMessage_CheckedChanged
                 m_bMessage.Checked = False
+                AddHandler m_bMessage.CheckedChanged, AddressOf m_bMessage_CheckedChanged
                 MsgBox(info)
             End If
         Else

@@ -60,10 +60,24 @@ Public Class SessionTests
     <Fact>
     Public Sub EveryServerButtonWarnsWhenLoggedOut()
         LogOut()
-        For Each button In {Form.ButtonGetSvrInfo, Form.ButtonGetServerBusy, Form.ButtonGetFax, Form.ButtonDownFile,
-                            Form.ButtonDownFile2, Form.ButtonSendFax, Form.ButtonGroupFax, Form.ButtonGetStatus,
-                            Form.ButtonStopSendFax, Form.ButtonRetrySendFax}
+        Dim buttons = {Form.ButtonGetSvrInfo, Form.ButtonGetServerBusy, Form.ButtonGetFax, Form.ButtonDownFile,
+                       Form.ButtonDownFile2, Form.ButtonSendFax, Form.ButtonGroupFax, Form.ButtonGetStatus,
+                       Form.ButtonStopSendFax, Form.ButtonRetrySendFax}
+        For Each button In buttons
             Assert.Equal({"WARNNING: Please login first."}, Press(button))
         Next
+
+        ' As Load leaves the window when it cannot create the connection.
+        Dim created = Form.m_Connection
+        Run(Sub() Form.m_Connection = Nothing)
+        Try
+            Assert.Empty(Press(Form.ButtonLogin))
+            Assert.Equal("Login failed!", Run(Function() Form.m_strLoginState.Text))
+            For Each button In buttons
+                Assert.Equal({"WARNNING: Please login first."}, Press(button))
+            Next
+        Finally
+            Run(Sub() Form.m_Connection = created)
+        End Try
     End Sub
 End Class

@@ -7,15 +7,15 @@ Public Class CFX_MainForm
     Public m_Connection As Connection
 
     Private Sub ButtonLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogin.Click
-        Dim session As String
-        session = m_Connection?.Login(m_strAddress.Text, m_strUserName.Text, m_strPassword.Text)
-        If session = "SUCCESS" Then
+        Dim info As String
+        info = m_Connection?.Login(m_strAddress.Text, m_strUserName.Text, m_strPassword.Text)
+        If info = "SUCCESS" Then
             m_strLoginState.Text = "Login success!"
             ButtonLogout.Enabled = True
             ButtonLogin.Enabled = False
         Else
-            If Len(session) > 0 Then
-                MsgBox(session)
+            If Len(info) > 0 Then
+                MsgBox(info)
             End If
             m_strLoginState.Text = "Login failed!"
             ButtonLogin.Enabled = True
@@ -25,9 +25,9 @@ Public Class CFX_MainForm
     End Sub
 
     Private Sub ButtonLogout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogout.Click
-        Dim session As String
-        session = m_Connection.Logout()
-        If session = "SUCCESS" Then
+        Dim info As String
+        info = m_Connection.Logout()
+        If info = "SUCCESS" Then
             ButtonLogout.Enabled = False
             ButtonLogin.Enabled = True
             m_strLoginState.Text = "Logout done!"
@@ -38,7 +38,7 @@ Public Class CFX_MainForm
         End If
     End Sub
 
-    Private Sub CFX_SDK_VB6_SAMPLE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CFX_MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         m_strAddress.Text = "192.168.5.58"
         m_strUserName.Text = "admin"
@@ -94,13 +94,13 @@ Errline:
             If taskInfo <> "NO NEW FAX" Then
                 num = m_Connection.GetValue(taskInfo, "COUNT")
                 If num > 0 Then
-                    Dim Time1 As String
+                    Dim strTime As String
 
-                    Time1 = m_Connection.GetValue(taskInfo, "TIME")
+                    strTime = m_Connection.GetValue(taskInfo, "TIME")
                     ' Both pickers get the same TIME value and the task box is updated, so the
                     ' next Get Fax call sends this fax's time and task.
-                    m_dtFaxDate.Value = CDate(Time1)
-                    m_dtFaxTime.Value = CDate(Time1)
+                    m_dtFaxDate.Value = CDate(strTime)
+                    m_dtFaxTime.Value = CDate(strTime)
 
                     m_nFaxTaskID.Text = m_Connection.GetValue(taskInfo, "TASK")
                     m_strFaxFileID.Text = m_Connection.GetValue(taskInfo, "FILE")

@@ -3,7 +3,6 @@ Imports System.Runtime.InteropServices
 Module Module1
 
     Private Const GWL_WNDPROC = (-4)
-    Private PrevProc As IntPtr
     Private Const WM_CLN_DOWN_FILE_BEGIN = 1533
     Private Const WM_CLN_DOWN_FILE_PERCENT = 1534
     Private Const WM_CLN_DOWN_FILE_END = 1535
@@ -60,16 +59,16 @@ Module Module1
             CFX_MainForm.m_nSendTaskID.Text = CStr(wParam)
 
 
-            Dim CorpName As String
+            Dim strStatus As String
             Dim nPercent As Integer
-            CorpName = CFX_MainForm.m_Connection.GetSendFaxStatus(CLng(CFX_MainForm.m_nSendTaskID.Text))
+            strStatus = CFX_MainForm.m_Connection.GetSendFaxStatus(CLng(CFX_MainForm.m_nSendTaskID.Text))
             ' If reading the status fails, the remaining status, page and progress updates are
             ' skipped.
             On Error GoTo MsgError
-            CFX_MainForm.m_strSendStatus.Text = CFX_MainForm.m_Connection.GetValue(CorpName, "STATUS")
-            CFX_MainForm.m_strSendPage.Text = CFX_MainForm.m_Connection.GetValue(CorpName, "PAGE")
+            CFX_MainForm.m_strSendStatus.Text = CFX_MainForm.m_Connection.GetValue(strStatus, "STATUS")
+            CFX_MainForm.m_strSendPage.Text = CFX_MainForm.m_Connection.GetValue(strStatus, "PAGE")
 
-            nPercent = CFX_MainForm.m_Connection.GetValue(CorpName, "PERCENT")
+            nPercent = CFX_MainForm.m_Connection.GetValue(strStatus, "PERCENT")
             CFX_MainForm.m_ctrlProgressSend.Value = nPercent
 MsgError:
 
